@@ -1162,6 +1162,10 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
         ' exchange, so the other SerialPort object can open the same port name. The timer is
         ' re-armed only while either channel runs.
         SendButtons()
+        ' A channel 2 command leaves its port open while polling runs; channel 1 needs the name.
+        If SrlPort2.IsOpen Then
+            SrlPort2.Close()
+        End If
         ' One variable takes both ByRef results; they are not inspected.
         Dim blnDummy As Boolean
         If blnRun1 Then
@@ -1560,9 +1564,9 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
                 bytSum = bytSum Xor CByte(Asc(strSpeed.Substring(intCount, 1)))
 
             Next
-            bytChar = (bytSum >> 4) + 48           'high nibble to ASCII digit
+            bytChar = Asc(Hex(bytSum >> 4))       'high nibble to hex digit
             strSend = strSend & Chr(bytChar)
-            bytChar = (bytSum And &HF) + 48        'low nibble to ASCII digit
+            bytChar = Asc(Hex(bytSum And &HF))     'low nibble to hex digit
             strSend = strSend & Chr(bytChar)
             strSend = strSend & vbCrLf
             strReturn = strSend
@@ -1597,9 +1601,9 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
             ' Worked example for "+000": 110 XOR 43 = 69, then XOR 48 three times gives 117 =
             ' 0x75. That yields '7' and '5', so the frame is "$PCRSP,+000*75" plus CR LF, 16
             ' characters, matching the 16 bytes callers expect back.
-            bytChar = (bytSum >> 4) + 48           'high nibble to ASCII digit
+            bytChar = Asc(Hex(bytSum >> 4))       'high nibble to hex digit
             strSend = strSend & Chr(bytChar)
-            bytChar = (bytSum And &HF) + 48        'low nibble to ASCII digit
+            bytChar = Asc(Hex(bytSum And &HF))     'low nibble to hex digit
             strSend = strSend & Chr(bytChar)
             strSend = strSend & vbCrLf
             strReturn = strSend
