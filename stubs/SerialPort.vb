@@ -4,7 +4,6 @@
 ' attached. Bytes written go to the device on the port; its answer waits in the input buffer and
 ' DataReceived is raised on a background thread, as the real port does.
 Imports System.ComponentModel
-Imports System.IO
 Imports System.Text
 Imports System.Threading
 
