@@ -70,8 +70,9 @@ Friend Class MotorJoyController
     Private Function Status() As String
         Dim intFaults As Integer = If(blnRunning, 0, Halted) Or If(blnDamaged, Damaged, 0)
         blnDamaged = False
-        Dim strBody As String = "PCRST,R," & If(Rpm() < 0, "-", "+") & Math.Abs(Rpm()).ToString("000") & _
-            ",V," & Volts.ToString("000") & ",A," & (Math.Abs(Rpm()) \ 4).ToString("000") & ",F," & intFaults.ToString("X4")
+        Dim intRpm As Integer = Rpm()
+        Dim strBody As String = "PCRST,R," & If(intRpm < 0, "-", "+") & Math.Abs(intRpm).ToString("000") & _
+            ",V," & Volts.ToString("000") & ",A," & (Math.Abs(intRpm) \ 4).ToString("000") & ",F," & intFaults.ToString("X4")
         Return "$" & strBody & "*" & Checksum(strBody) & vbCrLf
     End Function
 

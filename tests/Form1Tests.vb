@@ -13,6 +13,8 @@ Public Class Form1Tests
     Implements IDisposable
 
     Private Const StatusFrame As String = "$PCRCC,S*3E" & vbCrLf
+    ' A well-formed status sentence: RPM +099 and fault word A53C.
+    Private Const Sentence As String = "$PCRST,R,+099,V,024,A,024,F,A53C*5A" & vbCrLf
     Private ReadOnly strFolder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly frm As GaltaNor.Form1 = GaltaNor.My.MyProject.Forms.Form1
     ' Captions of the message boxes the program raised; each is closed so no test hangs on it.
@@ -309,7 +311,7 @@ Public Class Form1Tests
     <InlineData(1, " Echo Error")>
     <InlineData(46, " CRC Error ")>
     Public Sub BadEchoOrChecksum_CountsAsRetryNotReading(ByVal intAt As Integer, ByVal strError As String)
-        Dim reply As Char() = (StatusFrame & "$PCRST,R,+099,V,024,A,024,F,A53C*5A" & vbCrLf).ToCharArray()
+        Dim reply As Char() = (StatusFrame & Sentence).ToCharArray()
         reply(intAt) = "#"c
         GaltaNor.SerialCables.Attach("COM3", Answering("", New String(reply)))
         Start()
@@ -323,7 +325,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub FaultWord_HexDigitsBecomeSixteenBinaryDigits()
-        GaltaNor.SerialCables.Attach("COM3", Answering(StatusFrame, "$PCRST,R,+099,V,024,A,024,F,A53C*5A" & vbCrLf))
+        GaltaNor.SerialCables.Attach("COM3", Answering(StatusFrame, Sentence))
         Start()
         Choose(frm.mnuCOM1, "COM3")
         frm.btnStatus1.PerformClick()
