@@ -1111,7 +1111,7 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
             blnSendSpeed1 = False
             Call Communicate1(strSpeed1, 16, blnSuccessful, blnException, False)
         ElseIf blnSendSpeed2 Then
-            Dim strSpeed2 As String = speed2()
+            Dim strSpeed2 As String = If(mnuModeDuel.Checked, speed1(), speed2())
             blnSendSpeed2 = False
             Call Communicate2(strSpeed2, 16, blnSuccessful, blnException, False)
 
@@ -1684,7 +1684,7 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
 
         Else
             Timer1.Enabled = False
-            Call EnableRunPanels()
+            Call EnableRunPanels1()
             blnReadOther1 = False
             btnOther1.Text = "Read"
             lblOther1.ForeColor = Color.Black

@@ -273,24 +273,39 @@ Public Class Form1Tests
         Start()
         Choose(frm.mnuCOM1, "COM1")
         Choose(frm.mnuCOM2, "COM2")
+        frm.txtSpeed2.Text = "+012"
         Choose(frm.mnuMode, "Duel")
         frm.btnHLT1.PerformClick()
         SetSpeed("+040")
         frm.btnRUN1.PerformClick()
         frm.btnStatus1.PerformClick()
         Assert.True(WaitFor(Function() frm.lblRPM1.Text = "+040" And frm.lblRPM2.Text = "+040"))
+        SetSpeed("+055")
+        Assert.True(WaitFor(Function() frm.lblRPM1.Text = "+055" And frm.lblRPM2.Text = "+055"))
         frm.btnStatus1.PerformClick()
 
         Choose(frm.mnuCOM2, "COM1")
         frm.lblRPM2.Text = ""
         frm.btnStatus1.PerformClick()
         Assert.True(frm.Timer3.Enabled)
-        Assert.True(WaitFor(Function() frm.lblRPM1.Text = "+040" And frm.lblRPM2.Text = "+040"))
+        Assert.True(WaitFor(Function() frm.lblRPM1.Text = "+055" And frm.lblRPM2.Text = "+055"))
+        SetSpeed("+070")
+        ' Channel 2's queued frame goes out after channel 1's; the labels then show the end state.
+        Assert.True(WaitFor(Function() Not frm.blnSendSpeed2))
+        frm.lblRPM1.Text = ""
+        frm.lblRPM2.Text = ""
+        Assert.True(WaitFor(Function() frm.lblRPM1.Text = "+070" And frm.lblRPM2.Text = "+070"))
         frm.btnHLT1.PerformClick()
         Assert.True(WaitFor(Function() frm.lblRPM1.Text = "+000" And frm.lblRPM2.Text = "+000"))
         WaitFor(Function() Boxes.Count > 0, 1.5)
         Assert.Empty(Boxes)
         Assert.True(frm.blnRun1)
+
+        frm.btnStatus1.PerformClick()
+        frm.btnOther1.PerformClick()
+        frm.btnOther1.PerformClick()
+        Assert.True(frm.pnlRun1.Enabled)
+        Assert.False(frm.pnlRun2.Enabled)
     End Sub
 
     <Fact>
