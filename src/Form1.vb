@@ -191,7 +191,7 @@ Public Class Form1
             End If
 
         Catch ex As Exception
-
+            Call MainError()
         Finally
             'and closes the file
             FileClose(1)
@@ -1170,14 +1170,14 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
         Dim blnDummy As Boolean
         If blnRun1 Then
             Call Communicate1(strStat, 50, blnDummy, blnDummy, True)
-            Call Communicate1(strOther, 5, blnDummy, blnDummy, False)
+            Call Communicate1(strOther, 7, blnDummy, blnDummy, False)
             If SrlPort1.IsOpen Then
                 SrlPort1.Close()
             End If
         End If
         If blnRun2 Then
             Call Communicate2(strStat, 50, blnDummy, blnDummy, True)
-            Call Communicate2(strOther, 5, blnDummy, blnDummy, False)
+            Call Communicate2(strOther, 7, blnDummy, blnDummy, False)
             If SrlPort2.IsOpen Then
                 SrlPort2.Close()
             End If

@@ -289,6 +289,9 @@ Public Class Form1Tests
         frm.btnStatus1.PerformClick()
         Assert.True(frm.Timer3.Enabled)
         Assert.True(WaitFor(Function() frm.lblRPM1.Text = "+055" And frm.lblRPM2.Text = "+055"))
+        ' Each turn reads the resolver too, whose reply is 7 bytes.
+        Assert.True(WaitFor(Function() frm.lblOther1.ForeColor = Color.Red And frm.lblOther2.ForeColor = Color.Red))
+        Assert.Matches("^[0-9A-F]{4}$", frm.lblOther2.Text)
         SetSpeed("+070")
         ' Channel 2's queued frame goes out after channel 1's; the labels then show the end state.
         Assert.True(WaitFor(Function() Not frm.blnSendSpeed2))
