@@ -60,12 +60,12 @@ Public Class Form1
 
         'Set Comm Params
         ' set bits per second to 4800
-        SrlPort1.BaudRate = "4800"
+        SrlPort1.BaudRate = 4800
         ' Set receive buffer to 1 bytes
         SrlPort1.ReceivedBytesThreshold = 1
 
         ' set bits per second to 4800
-        SrlPort2.BaudRate = "4800"
+        SrlPort2.BaudRate = 4800
         ' Set receive buffer to 1 bytes
         SrlPort2.ReceivedBytesThreshold = 1
 
@@ -138,9 +138,7 @@ Public Class Form1
         ' text.
         Dim KeyAscii As Integer = 0
         Dim bOK As Boolean = False
-        Dim sTxt As TextBox
 
-        sTxt = sender
         KeyAscii = Asc(e.KeyChar)
 
         If KeyAscii >= Keys.D0 And KeyAscii <= Keys.D9 Then
@@ -408,9 +406,6 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
                             bytCRC1 = Asc(gRxd1.Substring(41, 1))
                             bytCRC2 = Asc(gRxd1.Substring(42, 1)) 'get the second first byte
 
-                            bytCRC1 = CByte(bytCRC1)
-                            bytCRC2 = CByte(bytCRC2)
-
                             ' Each fault character is a hex digit: above '9' (57) subtract 55,
                             ' otherwise subtract 48. For example, 'A' gives 10.
                             If (bytCRC1 > 57) Then  'if 10 or higher
@@ -431,9 +426,6 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
 
                             bytCRC1 = Asc(gRxd1.Substring(43, 1))
                             bytCRC2 = Asc(gRxd1.Substring(44, 1)) 'get the second first byte
-
-                            bytCRC1 = CByte(bytCRC1)
-                            bytCRC2 = CByte(bytCRC2)
 
                             If (bytCRC1 > 57) Then  'if 10 or higher
                                 bytCRC1 -= 55
@@ -665,9 +657,6 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
                             'over ride the defult set by the txtcolums when this command is sent out
                             bytCRC1 = Asc(gRxd2.Substring(41, 1))
                             bytCRC2 = Asc(gRxd2.Substring(42, 1)) 'get the second first byte
-
-                            bytCRC1 = CByte(bytCRC1)
-                            bytCRC2 = CByte(bytCRC2)
                             If (bytCRC1 > 57) Then  'if 10 or higher
                                 bytCRC1 -= 55
                             Else               'if 0-9
@@ -684,9 +673,6 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
 
                             bytCRC1 = Asc(gRxd2.Substring(43, 1))
                             bytCRC2 = Asc(gRxd2.Substring(44, 1)) 'get the second first byte
-
-                            bytCRC1 = CByte(bytCRC1)
-                            bytCRC2 = CByte(bytCRC2)
 
                             If (bytCRC1 > 57) Then  'if 10 or higher
                                 bytCRC1 -= 55
@@ -1266,10 +1252,8 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
     ''' The settings folder must exist before INIWrite can create the file.
     ''' </summary>
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim dir As DirectoryInfo
-
         If Not (Directory.Exists(g_AppFolder)) Then
-            dir = Directory.CreateDirectory(g_AppFolder)
+            Directory.CreateDirectory(g_AppFolder)
         End If
 
         ' Init runs after INIRead so it sees the saved mode when enabling the run panel.
@@ -1332,7 +1316,6 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
         Dim J As Integer
         Try
             Dim Mnu1 As New ToolStripMenuItem
-            Dim Mnu2 As New ToolStripMenuItem
 
             ' Close serial port before changing port
             If SrlPort1.IsOpen Then
@@ -1408,7 +1391,6 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
 
         Try
             Dim Mnu1 As New ToolStripMenuItem
-            Dim Mnu2 As New ToolStripMenuItem
 
             ' Close serial port before changing port
             If SrlPort2.IsOpen Then
