@@ -53,10 +53,10 @@ Public Class Form1
     'Code for Loading
     Public Sub Init()
         ' Initalize Messages
-        Dim strBuild2(12) As Byte
+        Dim bytFrame(12) As Byte
         ' ReceivedBytesThreshold 1 raises DataReceived for each incoming byte, letting the wait
         ' loop react as soon as the reply is complete.
-        Dim strBuild1(4) As Byte
+        Dim bytOther(4) As Byte
 
         'Set Comm Params
         ' set bits per second to 4800
@@ -79,49 +79,49 @@ Public Class Form1
         ' The two characters after '*' are the hex XOR of every character between '$' and '*'.
         ' Here that is 0x6D for "PCRCC," XOR 0x53 for 'S' = 0x3E. Changing byte 7 therefore also
         ' changes bytes 9 and 10.
-        strBuild2(0) = 36       '$
-        strBuild2(1) = 80       'P
-        strBuild2(2) = 67       'C
-        strBuild2(3) = 82       'R
-        strBuild2(4) = 67       'C
-        strBuild2(5) = 67       'C
-        strBuild2(6) = 44       ',
-        strBuild2(7) = 83       'S
-        strBuild2(8) = 42       '*
-        strBuild2(9) = 51       '3
-        strBuild2(10) = 69      'E
-        strBuild2(11) = 13      'cr
-        strBuild2(12) = 10      'lf
+        bytFrame(0) = 36       '$
+        bytFrame(1) = 80       'P
+        bytFrame(2) = 67       'C
+        bytFrame(3) = 82       'R
+        bytFrame(4) = 67       'C
+        bytFrame(5) = 67       'C
+        bytFrame(6) = 44       ',
+        bytFrame(7) = 83       'S
+        bytFrame(8) = 42       '*
+        bytFrame(9) = 51       '3
+        bytFrame(10) = 69      'E
+        bytFrame(11) = 13      'cr
+        bytFrame(12) = 10      'lf
 
-        strStat = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(strBuild2) 'Convert ASCII bytes to string
+        strStat = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(bytFrame) 'Convert ASCII bytes to string
 
         ' Only the letter and its two checksum digits change between commands; 0x6D XOR 0x48 =
         ' 0x25.
-        strBuild2(7) = 72       'H 
-        strBuild2(9) = 50       '2
-        strBuild2(10) = 53      '5
+        bytFrame(7) = 72       'H 
+        bytFrame(9) = 50       '2
+        bytFrame(10) = 53      '5
 
-        strHalt = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(strBuild2) 'Convert ASCII bytes to string
+        strHalt = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(bytFrame) 'Convert ASCII bytes to string
 
-        strBuild2(7) = 84       'T
-        strBuild2(9) = 51       '3
-        strBuild2(10) = 57      '9
+        bytFrame(7) = 84       'T
+        bytFrame(9) = 51       '3
+        bytFrame(10) = 57      '9
 
-        strTest = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(strBuild2) 'Convert ASCII bytes to string
+        strTest = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(bytFrame) 'Convert ASCII bytes to string
 
-        strBuild2(7) = 82       'R
-        strBuild2(9) = 51       '3
-        strBuild2(10) = 70      'F
-        strRun = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(strBuild2) 'Convert ASCII bytes to string
+        bytFrame(7) = 82       'R
+        bytFrame(9) = 51       '3
+        bytFrame(10) = 70      'F
+        strRun = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(bytFrame) 'Convert ASCII bytes to string
 
         ' The resolver request is not '$' framed and ends with CR only.
-        strBuild1(0) = 57       '9
-        strBuild1(1) = 57       '9
-        strBuild1(2) = 82       'R
-        strBuild1(3) = 65       'A
-        strBuild1(4) = 13       'cr
+        bytOther(0) = 57       '9
+        bytOther(1) = 57       '9
+        bytOther(2) = 82       'R
+        bytOther(3) = 65       'A
+        bytOther(4) = 13       'cr
 
-        strOther = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(strBuild1) 'Convert ASCII bytes to string
+        strOther = System.Text.Encoding.GetEncoding("Windows-1252").GetChars(bytOther) 'Convert ASCII bytes to string
 
         If mnuModeDuel.Checked Then
             pnlRun2.Enabled = False
@@ -1192,8 +1192,8 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
     'Fill in the COM ports available
     Public Sub FillCOMMenu()
         Dim I As Integer
-        Dim strDA1 As String
-        Dim strDA2 As String
+        Dim strCurrentItem1 As String
+        Dim strCurrentItem2 As String
         ' Only ports present now are listed; the saved port name is kept even if missing.
         Dim strPortList() As String = IO.Ports.SerialPort.GetPortNames
         ' Keep list of ports available
@@ -1201,8 +1201,8 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
         Dim myItem2 As New ToolStripMenuItem
         Try
 
-            strDA1 = "mnu" & SrlPort1.PortName
-            strDA2 = "mnu" & SrlPort2.PortName
+            strCurrentItem1 = "mnu" & SrlPort1.PortName
+            strCurrentItem2 = "mnu" & SrlPort2.PortName
             ' Ensure list doesnt repeat
             mnuCOM1.DropDownItems.Clear()
             mnuCOM2.DropDownItems.Clear()
@@ -1231,11 +1231,11 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
                     mnuCOM1.DropDownItems.Insert(I, myItem1)
                     ' Both menus get the same ports at the same index, so they stay aligned.
                     mnuCOM2.DropDownItems.Insert(I, myItem2)
-                    If myItem1.Name = strDA1 Then
+                    If myItem1.Name = strCurrentItem1 Then
                         myItem1.Checked = True
                     End If
 
-                    If myItem2.Name = strDA2 Then
+                    If myItem2.Name = strCurrentItem2 Then
                         myItem2.Checked = True
                     End If
                 End If
