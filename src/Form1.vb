@@ -54,14 +54,14 @@ Public Class Form1
     Public Sub Init()
         ' Initalize Messages
         Dim bytFrame(12) As Byte
-        ' ReceivedBytesThreshold 1 raises DataReceived for each incoming byte, letting the wait
-        ' loop react as soon as the reply is complete.
         Dim bytOther(4) As Byte
 
         'Set Comm Params
         ' set bits per second to 4800
         SrlPort1.BaudRate = 4800
         ' Set receive buffer to 1 bytes
+        ' ReceivedBytesThreshold 1 raises DataReceived for each incoming byte, letting the wait
+        ' loop react as soon as the reply is complete.
         SrlPort1.ReceivedBytesThreshold = 1
 
         ' set bits per second to 4800
@@ -558,7 +558,7 @@ ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectD
 
     ''' <summary>
     ''' Channel 2 counterpart of Communicate1, with the same framing, offsets, retry limit and
-    ''' cleanup on SrlPort2. The Static above is its retry count across calls.
+    ''' cleanup on SrlPort2. Its Static bytRetries2 is the retry count across calls.
     ''' </summary>
     Public Sub Communicate2(ByVal strTxd As String, ByVal bytNumBytes As Byte, _
 ByRef blnSuccessful As Boolean, ByRef blnException As Boolean, ByVal blnCollectData As Boolean)
